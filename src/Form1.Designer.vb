@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class Form1
     Inherits System.Windows.Forms.Form
 
@@ -839,4 +840,93 @@ Partial Class Form1
         Me.PerformLayout()
 
     End Sub
+
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents chkEnabled_h As System.Windows.Forms.CheckBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents numFrom_h As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numTo_h As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numRank_h As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblRoop_h As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents pl_h As System.Windows.Forms.Panel
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents grpOption As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents chkEnabled_CAA As System.Windows.Forms.CheckBox
+    Friend WithEvents pl_CAA As System.Windows.Forms.Panel
+    Friend WithEvents numFrom_CAA As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numTo_CAA As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numRank_CAA As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblRoop_CAA As System.Windows.Forms.Label
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents txtCpue3 As System.Windows.Forms.TextBox
+    Friend WithEvents txtCpue2 As System.Windows.Forms.TextBox
+    Friend WithEvents txtCpue1 As System.Windows.Forms.TextBox
+    Friend WithEvents chkEnabled_CPUE3 As System.Windows.Forms.CheckBox
+    Friend WithEvents pl_CPUE3 As System.Windows.Forms.Panel
+    Friend WithEvents numFrom_CPUE3 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numTo_CPUE3 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numRank_CPUE3 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblRoop_CPUE3 As System.Windows.Forms.Label
+    Friend WithEvents chkEnabled_CPUE2 As System.Windows.Forms.CheckBox
+    Friend WithEvents pl_CPUE2 As System.Windows.Forms.Panel
+    Friend WithEvents numFrom_CPUE2 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numTo_CPUE2 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numRank_CPUE2 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblRoop_CPUE2 As System.Windows.Forms.Label
+    Friend WithEvents chkEnabled_CPUE1 As System.Windows.Forms.CheckBox
+    Friend WithEvents pl_CPUE1 As System.Windows.Forms.Panel
+    Friend WithEvents numFrom_CPUE1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numTo_CPUE1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numRank_CPUE1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblRoop_CPUE1 As System.Windows.Forms.Label
+    Friend WithEvents lblTotalRoop As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkEnabled_SR As System.Windows.Forms.CheckBox
+    Friend WithEvents pl_SR As System.Windows.Forms.Panel
+    Friend WithEvents numFrom_SR As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numTo_SR As System.Windows.Forms.NumericUpDown
+    Friend WithEvents numRank_SR As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblRoop_SR As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents lblPastDate As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents btnEnd As System.Windows.Forms.Button
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents btnStop As System.Windows.Forms.Button
+    Friend WithEvents btnStart As System.Windows.Forms.Button
+    Friend WithEvents btnResume As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents txtLog3 As System.Windows.Forms.TextBox
+    Friend WithEvents txtLog2 As System.Windows.Forms.TextBox
+    Friend WithEvents txtLog1 As System.Windows.Forms.TextBox
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents BackgroundWorker1 As System.ComponentModel.BackgroundWorker
 End Class

@@ -3,7 +3,7 @@ Option Explicit On
 Imports System.IO
 Imports DotEsl.Core
 
-Module Module_Variable
+Public Module Module_Variable
 
 #Region "--- 定　数 ---"
 

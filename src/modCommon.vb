@@ -289,4 +289,26 @@ Module modCommon
 
     End Function
 
+    ''' <summary>
+    ''' 起動: ログ出力先とファイル名を設定し、起動チェックに通ればメイン画面を開く
+    ''' </summary>
+    <STAThread()>
+    Public Sub Main()
+
+        Dim oEnv As New Env     'ログ出力先 (ASPIC フォルダ)
+
+        _AspmExe = _AppPath & "aspm.exe"
+        _AspmFile = _AppPath & "Aspm.pin"
+        _ControlFile = _AppPath & "control.inp"
+        _FisheryFile = _AppPath & "fishery.inp"
+        _IndexFile = _AppPath & "index.inp"
+        _OutputCsv = _AppPath & "BatchASPM.csv"
+
+        '起動チェック (問題があればメッセージを表示して終了)
+        If CheckStart() Then Exit Sub
+
+        Application.Run(New Form1)
+
+    End Sub
+
 End Module
