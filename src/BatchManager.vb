@@ -254,8 +254,10 @@ Public Class BatchManager
 
         ' The program is copied into the work folder for each set and deleted after it.
         File.Copy(opt_.AspicFile, aspicExeName, True)
-        ' Removing the old fit file keeps a previous set's result from being copied back below.
+        ' Removing the old fit files keeps a previous set's result from being copied back or read
+        ' below.
         If File.Exists(m_FitFile) Then File.Delete(m_FitFile)
+        If File.Exists(opt_.m_File.FitFileName) Then File.Delete(opt_.m_File.FitFileName)
 
         '現在のカレントを保存
         aspicExe = Directory.GetCurrentDirectory  'aspic.exeの場所
