@@ -54,7 +54,7 @@ Public Class BatchTests
             Sub(f)
                 SetPanel(f.chkEnabled_h, f.numFrom_h, f.numTo_h, f.numRank_h, 0.1D, 0.6D, 0.1D)
                 f.btnStart.PerformClick()
-                WaitUntil(Function() f.Label20.Text.StartsWith("2 /"))
+                WaitUntil(Function() f.ProgressBar1.Value >= 2)
                 f.btnStop.PerformClick()
                 Assert.True(f.btnResume.Enabled)
                 Assert.False(f.btnStart.Enabled)
@@ -75,7 +75,7 @@ Public Class BatchTests
                 frm = f
                 SetPanel(f.chkEnabled_h, f.numFrom_h, f.numTo_h, f.numRank_h, 0.1D, 1D, 0.1D)
                 f.btnStart.PerformClick()
-                WaitUntil(Function() f.Label20.Text.StartsWith("1 /"))
+                WaitUntil(Function() f.ProgressBar1.Value >= 1)
                 f.btnEnd.PerformClick()
             End Sub))
         Assert.True(frm.IsDisposed)

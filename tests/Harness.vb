@@ -59,8 +59,11 @@ Friend Module Harness
                 If frm Is Nothing OrElse Not frm.Visible Then Return
                 timer.Stop()
                 opened = True
-                If drive IsNot Nothing Then drive(frm)
-                If Not frm.IsDisposed Then frm.btnEnd.PerformClick()
+                Try
+                    If drive IsNot Nothing Then drive(frm)
+                Finally
+                    If Not frm.IsDisposed Then frm.btnEnd.PerformClick()
+                End Try
             End Sub
         timer.Start()
         modCommon.Main()
