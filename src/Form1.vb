@@ -18,7 +18,7 @@ Public Class Form1
     Private Const IDX_H As Integer = 0      'h (B1/K) 欄
     Private Const IDX_CPUE1 As Integer = 2  'CPUE1 欄
 
-    Private m_LoopMax As Long               '総実行回数
+    Private m_LoopMax As Long               '実行中のバッチの総実行回数
 #End Region
 
 #Region "画面"
@@ -106,11 +106,11 @@ Public Class Form1
         For i As Integer = 0 To lblRoop.Length - 1
             lblRoop(i).Text = GetRoopCount(i).ToString
         Next
-        m_LoopMax = GetRoopCount(IDX_H)
+        Dim total As Long = GetRoopCount(IDX_H)
         For i As Integer = 0 To txtCpue.Length - 1
-            m_LoopMax *= GetRoopCount(IDX_CPUE1 + i)
+            total *= GetRoopCount(IDX_CPUE1 + i)
         Next
-        lblTotalRoop.Text = m_LoopMax.ToString
+        lblTotalRoop.Text = total.ToString
     End Sub
 
     ''' <summary>

@@ -25,22 +25,33 @@ Friend Module Harness
         File.WriteAllText(_AppPath & "control.inp", File.ReadAllText(_AppPath & "control.inp").Replace(oldText, newText))
     End Sub
 
-    ''' <summary>開いているメッセージボックスの本文とタイトルを記録して閉じる</summary>
-    Private Sub CloseMessageBoxes()
+    ''' <summary>
+    ''' 表示中のメッセージボックスを閉じる (本文とタイトルは初回に記録)。閉じ終わるまで毎回呼ぶ。
+    ''' 開いているものがあれば True
+    ''' </summary>
+    Private Function CloseMessageBoxes() As Boolean
+        Dim found As Boolean = False
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            If f.GetType().Name <> "MessageBoxForm" OrElse Not closed.Add(f) Then Continue For
-            Dim body = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-            Messages.Add(f.Text & ":" & CStr(body?.GetValue(f)))
-            f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+            If f.GetType().Name <> "MessageBoxForm" Then Continue For
+            found = True
+            If Not f.Visible OrElse f.IsDisposed Then Continue For
+            If closed.Add(f) Then
+                Dim body = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Messages.Add(f.Text & ":" & CStr(body?.GetValue(f)))
+            End If
+            Try
+                f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+            Catch ex As Exception      '閉じ終えた直後
+            End Try
         Next
-    End Sub
+        Return found
+    End Function
 
-    ''' <summary>条件が成り立つまで画面を動かしながら待つ</summary>
+    ''' <summary>条件が成り立ち、メッセージボックスがすべて閉じるまで画面を動かしながら待つ</summary>
     Public Sub WaitUntil(ByVal cond As Func(Of Boolean), Optional ByVal seconds As Integer = 60)
         Dim limit = Now.AddSeconds(seconds)
-        Do Until cond()
+        Do While CloseMessageBoxes() OrElse Not cond()
             If Now > limit Then Throw New TimeoutException(String.Join(" | ", Messages))
-            CloseMessageBoxes()
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         Loop
