@@ -1,6 +1,5 @@
 ' DotEsl.Core の代替: 本物のライブラリは入手できないため、BatchASPM が呼ぶメンバだけを持つ。
 ' AppEnv2 がユーザー別のローカルフォルダとログファイルのパスを用意し、ELog がそこへ追記する。
-Imports System
 Imports System.IO
 Imports System.Reflection
 
