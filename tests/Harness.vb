@@ -65,7 +65,6 @@ Friend Module Harness
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick,
             Sub()
-                CloseMessageBoxes()
                 Dim frm = Application.OpenForms.OfType(Of Form1).FirstOrDefault()
                 If frm Is Nothing OrElse Not frm.Visible Then Return
                 timer.Stop()
@@ -77,20 +76,35 @@ Friend Module Harness
                 End Try
             End Sub
         timer.Start()
-        modCommon.Main()
+        WithMessages(Function()
+                         modCommon.Main()
+                         Return True
+                     End Function)
         timer.Stop()
         Return opened
     End Function
 
-    ''' <summary>メッセージボックスを閉じながら処理を実行する</summary>
+    ''' <summary>
+    ''' メッセージボックスを閉じながら処理を実行する。画面スレッドの例外はテストの失敗にする
+    ''' (Mono の描画 (WmPaint) でまれに出る GDI+ の例外は除く)
+    ''' </summary>
     Public Function WithMessages(Of T)(ByVal work As Func(Of T)) As T
+        Dim uiError As Exception = Nothing
+        Dim onError As Threading.ThreadExceptionEventHandler =
+            Sub(s, e)
+                If Not e.Exception.StackTrace.Contains("WmPaint") Then uiError = e.Exception
+            End Sub
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub() CloseMessageBoxes()
+        AddHandler Application.ThreadException, onError
         timer.Start()
         Try
-            Return work()
+            Dim result = work()
+            If uiError IsNot Nothing Then Throw New InvalidOperationException("画面の例外", uiError)
+            Return result
         Finally
             timer.Stop()
+            RemoveHandler Application.ThreadException, onError
         End Try
     End Function
 
