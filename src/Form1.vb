@@ -136,6 +136,9 @@ Public Class Form1
         Try
             If Not ReadFile_Inp(_ControlFile, FileInfo, MinMax, inData) Then Exit Sub
 
+            'B1/K の値 (報告の範囲は実行する最初と最後の値)
+            Dim B1Ks() As String = GetValues(IDX_H, MinMax.sB1k.sStart)
+
             With opt
                 .WorkPath = _AppPath & "work\"
                 .AspicFile = _AspmExe
@@ -146,9 +149,9 @@ Public Class Form1
                 .m_File.CSVFileName = _OutputCsv
                 .m_InpInfo = FileInfo
                 .B1K_Start = MinMax.sB1k.sStart
-                .B1K_Min = numFrom_h.Value
-                .B1K_Max = numTo_h.Value
-                .B1K_Step = numRank_h.Value
+                .B1K_Min = CDbl(B1Ks.FirstOrDefault)
+                .B1K_Max = CDbl(B1Ks.LastOrDefault)
+                .B1K_Step = If(IsUsed(IDX_H), numRank_h.Value, 0)
                 .m_BatchInfo_Fixing = New BatchFixingInformation With {
                     .Fox = FileInfo.Fox, .Logistic = FileInfo.Logistic,
                     .MSY_st = MinMax.sMSY.sStart, .MSY_Min = MinMax.sMSY.sMin, .MSY_Max = MinMax.sMSY.sMax,
@@ -156,8 +159,7 @@ Public Class Form1
                 .LoopStateChange = AddressOf OnLoopStateChange
             End With
 
-            'B1/K とデータ系列ごとの q の値
-            Dim B1Ks() As String = GetValues(IDX_H, MinMax.sB1k.sStart)
+            'データ系列ごとの q の値
             Dim qs(FileInfo.DataCnt - 1)() As String
             Dim total As Long = B1Ks.Length
             For i As Integer = 0 To FileInfo.DataCnt - 1

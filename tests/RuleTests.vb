@@ -126,7 +126,7 @@ Public Class RuleTests
         Dim lines = ReportLines().Select(Function(l) String.Join(",", l)).ToArray()
         Assert.Matches("^Time,0h0m,No of jobs,1,Average,\d+\.\d{4},Min/job,Sec/job,\d+\.\d{2}$", lines(0))
         Assert.Equal("Parameters,Model,B1/K,q(Longline Japan),q(Purse seine),MSY,K", lines(1))
-        Assert.Equal("Range (step),Fox,0.1-1 by 0.1,1.0E-04-1.0E-04 by 0-1,5.0E-05", lines(2))
+        Assert.Equal("Range (step),Fox,0.8-0.8 by 0,1.0E-04-1.0E-04 by 0-1,5.0E-05", lines(2))
         Assert.Equal("Flag (0: fixed / 1: estimate),,1,1,0,1,1", lines(3))
         Dim row = DataRows().Single()
         Assert.Equal({"FOX", "0.8", "1.0E-04", "5.0E-05", "1", "20", "1000", "10", "200", "10000"}, row.Skip(1).Take(10))
