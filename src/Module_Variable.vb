@@ -253,17 +253,17 @@ Public Module Module_Variable
             dig = CInt(Math.Floor(Math.Log(CType(value, Double), 10)))
 
             If dig > 0 Then
-                ' Integer division keeps only the leading digit: 1500 gives "1.0d3" and 2500 gives
-                ' "2.0d3".
-                strRtn = ((CType(value, Int64) \ 10 ^ dig)).ToString & ".0"
+                ' The mantissa keeps every digit and at least one decimal: 2000 gives "2.0d3" and
+                ' 2500 gives "2.5d3".
+                strRtn = (value / CDec(10 ^ dig)).ToString("0.0###############")
                 tbl(1) = dig.ToString
             ElseIf dig = 0 Then
                 ' Between 1 and 10 the value is kept as is: 5.5 gives "5.5d0".
                 strRtn = value.ToString
                 tbl(1) = "0"
             Else
-                ' For example, 0.5 gives dig -1 and "5.0d-1".
-                strRtn = (CType(value, Double) * 10 ^ Math.Abs(dig)).ToString & ".0"
+                ' For example, 0.5 gives dig -1 and "5.0d-1", and 0.25 gives "2.5d-1".
+                strRtn = (value * CDec(10 ^ Math.Abs(dig))).ToString("0.0###############")
                 tbl(1) = dig.ToString
             End If
             strRtn1 = strRtn & "d" & tbl(1)
@@ -633,12 +633,12 @@ Public Module Module_Variable
                                                                     Exit While
                                                                 ElseIf wFlg2 Then
                                                                     ' Every other line after the trajectory header with
-                                                                    ' at least three fields shifts TB. TB(0) takes the
+                                                                    ' at least four fields shifts TB. TB(0) takes the
                                                                     ' previous TB(1), and TB(1) takes the fourth field,
                                                                     ' so TB ends with the last two rows before the stop
                                                                     ' marker.
                                                                     iret = Get_Character_Division(inpStr, workMoji)
-                                                                    If iret >= 2 Then
+                                                                    If iret >= 3 Then
                                                                         FitInfo.TB(0) = FitInfo.TB(1)
                                                                         FitInfo.TB(1) = workMoji(3)
                                                                     End If

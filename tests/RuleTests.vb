@@ -87,7 +87,7 @@ Public Class RuleTests
         info.DataTitle(0) = "Series A"
         info.DataTitle(1) = "Series B"
         Dim fit As FitFileInfomation
-        Assert.True(ReadFile_FIT(TempFile(
+        Assert.True(WithMessages(Function() ReadFile_FIT(TempFile(
             " Loss(2)  Series B  2.0  0.82", " Loss(1)  Series A  1.0  0.91",
             " TOTAL OBJECTIVE FUNCTION:  3.0", " Maximum population size  K  1.0E+05",
             "q(2)  Series B  2.0E-03", "q(1)  Series A  1.0E-03",
@@ -95,8 +95,8 @@ Public Class RuleTests
             "MANAGEMENT and DERIVED PARAMETER ESTIMATES",
             " Maximum sustainable yield  MSY  2.0E+04", " Stock biomass giving MSY  Bmsy  5.0E+04",
             " Fishing mortality rate at MSY  Fmsy  0.4", "B./Bmsy  ratio  1.1", "F./Fmsy  ratio  0.9",
-            "ESTIMATED POPULATION TRAJECTORY", "1  2000  0.1  100", "2  2001  0.1  200", "3  2002  0.1  300",
-            "RESULTS FOR DATA SERIES", "4  2003  0.1  400", " Maximum sustainable yield  MSY  1.0"), info, fit))
+            "ESTIMATED POPULATION TRAJECTORY", "1  2000  0.1  100", "2  2001  0.1  200", "3  2002  0.1  300", "4  2003  -",
+            "RESULTS FOR DATA SERIES", "4  2003  0.1  400", " Maximum sustainable yield  MSY  1.0"), info, fit)))
         Assert.Equal({"0.91", "0.82"}, fit.R2)
         Assert.Equal({"1.0E-03", "2.0E-03"}, fit.qq)
         Assert.Equal({"3.0", "1.0E+05", "2.0E+04", "5.0E+04", "0.4", "1.1", "0.9"},
@@ -112,6 +112,7 @@ Public Class RuleTests
         Assert.Equal(1500.0, Get_Character_To_Number("1.5d3"))
         Assert.Equal(0.5, Get_Character_To_Number("5.0E-1"))
         Assert.Equal(0.0, Get_Character_To_Number(Nothing))
+        Assert.Equal({"2.5d3", "2.0d3", "2.5d-1", "5.0d-1"}, {2500D, 2000D, 0.25D, 0.5D}.Select(AddressOf Get_Number_To_Character))
         Dim fields() As String = Nothing
         Assert.Equal(1, Get_Character_Division("  Maximum sustainable yield   1.2E+03 ", fields))
         Assert.Equal({"Maximum sustainable yield ", "1.2E+03"}, fields)
