@@ -232,6 +232,9 @@ Public Class BatchManager
 
             Catch ex As Exception
                 Call DotEsl.Core.ELog.Error(ex, "")
+                'エラーで処理は止まる
+                State = BatchState.NONE
+                IsProcess = False
                 MessageBox.Show(ex.Message & " ループ回数:" & LoopCnt.ToString & "　[BatchedProcessing]", "エラー", MessageBoxButtons.OK)
             End Try
 
@@ -409,7 +412,7 @@ Public Class BatchManager
             sw = New StreamWriter(opt_.m_File.CSVHeaderFile, False, _Encode)
 
             '１行目
-            sWriteLine = "Time," & TimeSpan.Hours.ToString & "h" & CStr(TimeSpan.Minutes) & "m"
+            sWriteLine = "Time," & Fix(TimeSpan.TotalHours).ToString & "h" & CStr(TimeSpan.Minutes) & "m"
             sWriteLine = sWriteLine & ",No of jobs," & (RoopNo + 1).ToString
             ' Example: 90 minutes after 3 jobs (RoopNo 2) gives Average 30.0000 and Sec/job
             ' 1800.00.
