@@ -250,7 +250,7 @@ Public Class BatchManager
 
         Dim ret As String
 
-        Dim aspicExe As String
+        Dim currentDir As String
         Dim aspicExeName As String = opt_.WorkPath & "aspic.exe"
 
         Dim m_FitFile As String = opt_.WorkPath & Path.GetFileName(opt_.m_File.FitFileName)
@@ -263,7 +263,7 @@ Public Class BatchManager
         If File.Exists(opt_.m_File.FitFileName) Then File.Delete(opt_.m_File.FitFileName)
 
         '現在のカレントを保存
-        aspicExe = Directory.GetCurrentDirectory  'aspic.exeの場所
+        currentDir = Directory.GetCurrentDirectory
         ' The current directory is process-wide; it is changed so the relative program and input
         ' file names resolve in the work folder, and restored below.
         Directory.SetCurrentDirectory(opt_.WorkPath)    'aspic.exeのある場所に、カレントを変更
@@ -296,7 +296,7 @@ Public Class BatchManager
         opt_.LoopStateChange(New BatchThreadArgs With {.MessageType = BatchThreadMessageType.STDOUT_END})
 
         'カレントディレクトリを元に戻す
-        Directory.SetCurrentDirectory(CStr(aspicExe))
+        Directory.SetCurrentDirectory(currentDir)
         File.Delete(aspicExeName)
 
         Return ret
@@ -416,7 +416,7 @@ Public Class BatchManager
             sWriteLine = sWriteLine & ",No of jobs," & (RoopNo + 1).ToString
             ' Example: 90 minutes after 3 jobs (RoopNo 2) gives Average 30.0000 and Sec/job
             ' 1800.00.
-            sWriteLine = sWriteLine & ",Average," & (CDbl(TimeSpan.TotalMinutes) / CDbl(RoopNo + 1)).ToString("F4")
+            sWriteLine = sWriteLine & ",Average," & (TimeSpan.TotalMinutes / CDbl(RoopNo + 1)).ToString("F4")
             sWriteLine = sWriteLine & ",Min/job,Sec/job," & (TimeSpan.TotalSeconds / CDbl(RoopNo + 1)).ToString("F2")
             sw.WriteLine(sWriteLine)
 
@@ -521,7 +521,7 @@ Public Class BatchManager
         Dim Ret As Boolean = False
         Dim Kolon_Dec As Decimal
         Dim Msy_Dec As Decimal
-        Dim BK_Dec As Decimal
+        Dim R_Dec As Decimal
 
         Try
 
@@ -649,15 +649,15 @@ Public Class BatchManager
                     ' Logistic r = 4·MSY/K, otherwise e·MSY/K; MSY 100 and K 1000 give 0.4 and
                     ' about 0.2718. A K of zero throws in either branch, and the Catch reports it
                     ' with no row written.
-                    BK_Dec = (4 * Msy_Dec) / Kolon_Dec
+                    R_Dec = (4 * Msy_Dec) / Kolon_Dec
 
                 Else
                     '11/7/1項目訂正
-                    BK_Dec = CDec(Math.Exp(1) * CDbl(Msy_Dec) / CDbl(Kolon_Dec))
+                    R_Dec = CDec(Math.Exp(1) * CDbl(Msy_Dec) / CDbl(Kolon_Dec))
                     '11/7/1項目訂正
                 End If
                 '2011/3/16 追加　終了
-                sWriteLine = sWriteLine & "," & BK_Dec.ToString
+                sWriteLine = sWriteLine & "," & R_Dec.ToString
 
                 'K
                 Kolon_Dec = CDec(Get_Character_To_Number(FitInfo.KK))
