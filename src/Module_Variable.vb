@@ -193,8 +193,6 @@ Public Module Module_Variable
         Dim tbl() As String = New String(1) {} 'keeps parts of the strings containing numbers only
         Dim increment As Long = 0
 
-        Dim exp_char As String
-
         Try
             If (moji Is Nothing) Then
                 Get_Character_To_Number = 0
@@ -207,7 +205,6 @@ Public Module Module_Variable
                 MojiCode = "." Then
                     tbl(increment) &= MojiCode
                 ElseIf (MojiCode = "d" Or MojiCode = "D" Or MojiCode = "e" Or MojiCode = "E") Then
-                    exp_char = CStr(MojiCode).ToUpper
                     increment += 1
                     ' A second exponent letter ends the scan, and anything after it is ignored.
                     If (increment >= tbl.Length) Then
@@ -289,7 +286,6 @@ Public Module Module_Variable
         ' [in ] cwrk : 文字列
         '　out ] Moji : 分割　文字列
         Dim MojiCode As Char
-        Dim Code28 As Boolean
         Dim Space As Integer
         Dim MojiCnt As Integer
 
@@ -302,7 +298,6 @@ Public Module Module_Variable
             End If
             cwrk = cwrk.Trim
             MojiCnt = 0
-            Code28 = False
             Space = 0
             For Each MojiCode In cwrk
                 If MojiCode = " " Then
@@ -692,7 +687,7 @@ Public Module Module_Variable
         Dim recordNo As Long
 
         WriteFile = False
-        Dim AAA() As String
+        Dim Moji() As String
         Try
             recordNo = 0
             ' ファイルを開く
@@ -706,27 +701,27 @@ Public Module Module_Variable
             While sr.Peek() <> -1
                 inpStr = sr.ReadLine()
                 wFlg = False
-                AAA = Split(inpStr, " ")
+                Moji = Split(inpStr, " ")
                 workWord = "See notes at end of this file"
                 If inpStr.IndexOf(workWord, StringComparison.OrdinalIgnoreCase) > -1 Then
                     wFlg = True
-                    AAA(0) = BatchInfo.mod_LogFOX
+                    Moji(0) = BatchInfo.mod_LogFOX
 
                 Else
                     workWord = "B1/K (starting guess, usually 0 to 1)"
                     If inpStr.IndexOf(workWord, StringComparison.OrdinalIgnoreCase) > -1 Then
                         wFlg = True
-                        AAA(0) = BatchInfo.B1K_Start
+                        Moji(0) = BatchInfo.B1K_Start
                     Else
                         workWord = "MSY (starting guess)"
                         If inpStr.IndexOf(workWord, StringComparison.OrdinalIgnoreCase) > -1 Then
                             wFlg = True
-                            AAA(0) = BatchInfo_Fixing.MSY_st
+                            Moji(0) = BatchInfo_Fixing.MSY_st
                         Else
                             workWord = "K (carrying capacity) (starting guess)"
                             If inpStr.IndexOf(workWord, StringComparison.OrdinalIgnoreCase) > -1 Then
                                 wFlg = True
-                                AAA(0) = BatchInfo_Fixing.KK_st
+                                Moji(0) = BatchInfo_Fixing.KK_st
                             Else
                                 workWord = "q (starting guesses -- 1 per data series)"
                                 If inpStr.IndexOf(workWord, StringComparison.OrdinalIgnoreCase) > -1 Then
@@ -736,7 +731,7 @@ Public Module Module_Variable
                                     ' tokens.
                                     wFlg = True
                                     For i = 0 To BatchInfo.Data_Start.Length - 1
-                                        AAA(i) = BatchInfo.Data_Start(i)
+                                        Moji(i) = BatchInfo.Data_Start(i)
                                     Next
                                 Else
                                     workWord = "Min and max constraints -- MSY"
@@ -747,14 +742,14 @@ Public Module Module_Variable
                                     ' spaces restores the double gaps.
                                     If inpStr.IndexOf(workWord, StringComparison.OrdinalIgnoreCase) > -1 Then
                                         wFlg = True
-                                        AAA(0) = BatchInfo_Fixing.MSY_Min
-                                        AAA(2) = BatchInfo_Fixing.MSY_Max
+                                        Moji(0) = BatchInfo_Fixing.MSY_Min
+                                        Moji(2) = BatchInfo_Fixing.MSY_Max
                                     Else
                                         workWord = "Min and max constraints -- K"
                                         If inpStr.IndexOf(workWord, StringComparison.OrdinalIgnoreCase) > -1 Then
                                             wFlg = True
-                                            AAA(0) = BatchInfo_Fixing.KK_Min
-                                            AAA(2) = BatchInfo_Fixing.KK_Max
+                                            Moji(0) = BatchInfo_Fixing.KK_Min
+                                            Moji(2) = BatchInfo_Fixing.KK_Max
                                         End If
                                     End If
                                 End If
@@ -767,8 +762,8 @@ Public Module Module_Variable
                 ' layout ReadFile_Inp depends on survives the rewrite.
                 If wFlg Then
                     inpStr = ""
-                    For i = 0 To AAA.Length - 1
-                        inpStr = inpStr & AAA(i) & Space(1)
+                    For i = 0 To Moji.Length - 1
+                        inpStr = inpStr & Moji(i) & Space(1)
                     Next
                     inpStr = inpStr.Trim
                 End If
@@ -796,7 +791,7 @@ Public Module Module_Variable
                 sw = Nothing
             End If
 
-            AAA = Nothing
+            Moji = Nothing
 
         End Try
 
